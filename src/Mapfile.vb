@@ -41,13 +41,13 @@ Public Class Mapfile
             Print(1, Satz & vbCr)
         Loop
 
-        ' Scans back for the last backslash. For "D:\maps\city.map" it stops at 8, giving path1
-        ' "D:\maps" and path2 "city.map".
+        ' Scans back for the last backslash or slash. For "D:\maps\city.map" it stops at 8, giving
+        ' path1 "D:\maps" and path2 "city.map".
         StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\"
+        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"
             StrLen = StrLen - 1
         Loop
-        path1 = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                      'Pfad bis zum "\"
+        path1 = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                      'Pfad bis zum "\" oder "/"
         path2 = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)   'Mapname ohne Pfad
 
         ' A full path is kept unless its folder matches Application.StartupPath character for
@@ -91,7 +91,7 @@ Public Class Mapfile
         Dim path, name As String
 
         StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\"       'Maximale Länge des Pfades (only) bestimmen
+        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"       'Maximale Länge des Pfades (only) bestimmen
             StrLen = StrLen - 1
         Loop
         path = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                  'Pfad (only) bestimmen

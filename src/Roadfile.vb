@@ -33,13 +33,13 @@ Public Class Roadfile
             Print(1, Satz & vbCr)
         Loop
 
-        ' Walks back to the last backslash, which the text must contain. For "C:\prog\roads.txt"
-        ' the scan stops at 8, so path1 is "C:\prog" and path2 is "roads.txt".
+        ' Walks back to the last backslash or slash, one of which the text must contain. For
+        ' "C:\prog\roads.txt" the scan stops at 8, so path1 is "C:\prog" and path2 is "roads.txt".
         StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\"
+        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"
             StrLen = StrLen - 1
         Loop
-        path1 = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                 'Pfad bis zum "\"
+        path1 = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                 'Pfad bis zum "\" oder "/"
         path2 = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)   'Roadname ohne Pfad
 
         ' The bare name is stored only when the folder equals the startup path exactly. Otherwise
@@ -85,15 +85,15 @@ Public Class Roadfile
     End Sub
 
     ''' <summary>
-    ''' Opens the browser in the folder of the current text, found with the same backslash scan as
-    ''' Save_ini. Cancelling leaves the text unchanged.
+    ''' Opens the browser in the folder of the current text, found with the same backslash-or-slash
+    ''' scan as Save_ini. Cancelling leaves the text unchanged.
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim StrLen As Integer
         Dim path, name As String
 
         StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\"       'Maximale Länge des Pfades (only) bestimmen
+        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"       'Maximale Länge des Pfades (only) bestimmen
             StrLen = StrLen - 1
         Loop
         path = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                  'Pfad (only) bestimmen
