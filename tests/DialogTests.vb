@@ -1,0 +1,89 @@
+' The dialogs share VB file numbers 1 and 2 and the one n-Median.ini, so no two tests may run at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Tests of the start and of the dialogs' OK and Abbrechen jobs, on an n-Median.ini that each test
+''' writes into Application.StartupPath (the test host's folder) and removes afterwards.
+''' </summary>
+Public Class DialogTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Application.StartupPath
+    Private ReadOnly Ini As String = Path.Combine(Folder, "n-Median.ini")
+
+    Private Sub Write_ini(ParamArray Records() As String)
+        File.WriteAllText(Ini, String.Join(vbCrLf, Records) & vbCrLf)
+    End Sub
+
+    Private Function Records() As String()
+        Return File.ReadAllText(Ini).Split(New Char() {ChrW(13), ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+    Private Sub Save(Dialog As Object, Text As String)
+        Dialog.Controls("TextBox1").Text = Text
+        Dialog.Save_ini()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.Delete(Ini)
+        File.Delete(Path.Combine(Folder, "n-Median2.ini"))
+    End Sub
+
+    <Fact>
+    Public Sub Start_fill_then_OK_keeps_each_entry()
+        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\city.map")
+
+        Save(New Roadfile, Start.Read_ini("[Roadfile]", "Roadfile="))
+        Save(New Mapfile, Start.Read_ini("[Mapfile]", "Mapfile="))
+
+        Assert.Equal({"[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\city.map"}, Records())
+    End Sub
+
+    <Fact>
+    Public Sub Roadfile_OK_replaces_only_its_entry()
+        Write_ini("[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=roads.txt", "[Other]", "Key=1")
+
+        Save(New Roadfile, Folder & "\strassen.txt")
+        Assert.Equal({"[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=strassen.txt", "[Other]", "Key=1"}, Records())
+
+        ' The second save reads the file that the first one wrote with vbCr alone between records.
+        Save(New Roadfile, "D:\daten\strassen.txt")
+        Assert.Equal({"[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=D:\daten\strassen.txt", "[Other]", "Key=1"}, Records())
+        Assert.False(File.Exists(Path.Combine(Folder, "n-Median2.ini")))
+    End Sub
+
+    <Fact>
+    Public Sub Mapfile_OK_replaces_only_its_entry()
+        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map", "[Other]", "Key=1")
+
+        Save(New Mapfile, "D:\maps\karte.map")
+
+        Assert.Equal({"[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\karte.map", "[Other]", "Key=1"}, Records())
+        Assert.False(File.Exists(Path.Combine(Folder, "n-Median2.ini")))
+    End Sub
+
+    <Fact>
+    Public Sub OK_splits_forward_slash_paths()
+        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map")
+
+        Save(New Roadfile, Folder & "/other.txt")
+        Save(New Mapfile, "/daten/karten/other.map")
+
+        Assert.Equal({"[Roadfile]", "Roadfile=other.txt", "[Mapfile]", "Mapfile=/daten/karten/other.map"}, Records())
+    End Sub
+
+    <Fact>
+    Public Sub Abbrechen_closes_without_writing()
+        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map")
+
+        For Each Dialog As Form In New Form() {New Roadfile, New Mapfile}
+            Dialog.Show()
+            Dialog.Controls("TextBox1").Text = "D:\daten\anders.txt"
+            CType(Dialog.Controls("Button2"), Button).PerformClick()
+            Assert.False(Dialog.Visible)
+        Next
+
+        Assert.Equal({"[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map"}, Records())
+    End Sub
+
+End Class
