@@ -31,44 +31,48 @@ Public Class Mapfile
 
         ' File numbers 2 (source) and 1 (copy) are shared with Roadfile.Save_ini and are released
         ' by the FileClose calls below.
-        FileOpen(2, Application.StartupPath & "\n-Median.ini", OpenMode.Input)
-        FileOpen(1, Application.StartupPath & "\n-Median2.ini", OpenMode.Output)
+        Try
+            FileOpen(2, Application.StartupPath & "\n-Median.ini", OpenMode.Input)
+            FileOpen(1, Application.StartupPath & "\n-Median2.ini", OpenMode.Output)
 
-        ' Each record is copied before the check, so the [Mapfile] header itself stays in the
-        ' output.
-        Do Until Satz = "[Mapfile]" Or EOF(2) = True
-            Input(2, Satz)
-            Print(1, Satz & vbCr)
-        Loop
+            ' Each record is copied before the check, so the [Mapfile] header itself stays in the
+            ' output.
+            Do Until Satz = "[Mapfile]" Or EOF(2) = True
+                Input(2, Satz)
+                Print(1, Satz & vbCr)
+            Loop
 
-        ' Scans back for the last backslash or slash. For "D:\maps\city.map" it stops at 8, giving
-        ' path1 "D:\maps" and path2 "city.map".
-        StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"
-            StrLen = StrLen - 1
-        Loop
-        path1 = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                      'Pfad bis zum "\" oder "/"
-        path2 = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)   'Mapname ohne Pfad
+            ' Scans back for the last backslash or slash. For "D:\maps\city.map" it stops at 8, giving
+            ' path1 "D:\maps" and path2 "city.map". A text without either stops it at 0, with path1 "".
+            StrLen = Len(TextBox1.Text)
+            Do While StrLen > 0 AndAlso Mid(TextBox1.Text, StrLen, 1) <> "\" AndAlso Mid(TextBox1.Text, StrLen, 1) <> "/"
+                StrLen = StrLen - 1
+            Loop
+            path1 = Microsoft.VisualBasic.Left(TextBox1.Text, Math.Max(StrLen - 1, 0))                      'Pfad bis zum "\" oder "/"
+            path2 = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)   'Mapname ohne Pfad
 
-        ' A full path is kept unless its folder matches Application.StartupPath character for
-        ' character.
-        If path1 <> Application.StartupPath Then                'Falls File nicht im gleichen Verzeichnis wie Exe liegt, Pfad + Filename abspeichern
-            Print(1, "Mapfile=" & TextBox1.Text & vbCr)
-        Else
-            Print(1, "Mapfile=" & path2 & vbCr)                 'Nur Filename abspeichern
-        End If
+            ' A full path is kept unless its folder matches Application.StartupPath character for
+            ' character.
+            If path1 <> Application.StartupPath Then                'Falls File nicht im gleichen Verzeichnis wie Exe liegt, Pfad + Filename abspeichern
+                Print(1, "Mapfile=" & TextBox1.Text & vbCr)
+            Else
+                Print(1, "Mapfile=" & path2 & vbCr)                 'Nur Filename abspeichern
+            End If
 
-        ' Discards the record that held the previous map entry.
-        Input(2, Satz)  'Original-Line wegspeichern: ""
+            ' Discards the record that held the previous map entry.
+            Input(2, Satz)  'Original-Line wegspeichern: ""
 
-        ' Copies the remaining records to the end of the source.
-        Do Until EOF(2) = True
-            Input(2, Satz)
-            Print(1, Satz & vbCr)
-        Loop
-
-        FileClose(2)        'Beide Files schließen
-        FileClose(1)
+            ' Copies the remaining records to the end of the source.
+            Do Until EOF(2) = True
+                Input(2, Satz)
+                Print(1, Satz & vbCr)
+            Loop
+        Finally
+            ' Both files are closed also when a read fails, so that the next save can open them;
+            ' they must be closed before the delete and move act on them by name.
+            FileClose(2)        'Beide Files schließen
+            FileClose(1)
+        End Try
 
         ' Delete comes before MoveFile because the FileSystemObject's MoveFile refuses an existing
         ' destination.
@@ -91,10 +95,10 @@ Public Class Mapfile
         Dim path, name As String
 
         StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"       'Maximale Länge des Pfades (only) bestimmen
+        Do While StrLen > 0 AndAlso Mid(TextBox1.Text, StrLen, 1) <> "\" AndAlso Mid(TextBox1.Text, StrLen, 1) <> "/"       'Maximale Länge des Pfades (only) bestimmen
             StrLen = StrLen - 1
         Loop
-        path = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                  'Pfad (only) bestimmen
+        path = Microsoft.VisualBasic.Left(TextBox1.Text, Math.Max(StrLen - 1, 0))                  'Pfad (only) bestimmen
         name = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)    'Filename (ohne Pfad) bestimmen
         OpenFileDialog1.InitialDirectory = path                 'Pfad zu diesen Verzeichnis
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then      '"Datei-öffnen"-Dialog

@@ -22,46 +22,50 @@ Public Class Roadfile
 
         ' File 2 is the original and file 1 the new copy. Mapfile.Save_ini uses the same numbers,
         ' so both must be closed before it runs.
-        FileOpen(2, Application.StartupPath & "\n-Median.ini", OpenMode.Input)
-        FileOpen(1, Application.StartupPath & "\n-Median2.ini", OpenMode.Output)
+        Try
+            FileOpen(2, Application.StartupPath & "\n-Median.ini", OpenMode.Input)
+            FileOpen(1, Application.StartupPath & "\n-Median2.ini", OpenMode.Output)
 
-        ' The header is printed before the test, so it stays in the copy. Satz starts as Nothing,
-        ' which never equals the header, so at least one record is read.
-        Do Until Satz = "[Roadfile]" Or EOF(2) = True
-            Input(2, Satz)
-            ' Print adds no line end, so vbCr is the only separator written.
-            Print(1, Satz & vbCr)
-        Loop
+            ' The header is printed before the test, so it stays in the copy. Satz starts as Nothing,
+            ' which never equals the header, so at least one record is read.
+            Do Until Satz = "[Roadfile]" Or EOF(2) = True
+                Input(2, Satz)
+                ' Print adds no line end, so vbCr is the only separator written.
+                Print(1, Satz & vbCr)
+            Loop
 
-        ' Walks back to the last backslash or slash, one of which the text must contain. For
-        ' "C:\prog\roads.txt" the scan stops at 8, so path1 is "C:\prog" and path2 is "roads.txt".
-        StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"
-            StrLen = StrLen - 1
-        Loop
-        path1 = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                 'Pfad bis zum "\" oder "/"
-        path2 = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)   'Roadname ohne Pfad
+            ' Walks back to the last backslash or slash. For "C:\prog\roads.txt" the scan stops at 8,
+            ' so path1 is "C:\prog" and path2 is "roads.txt". Without either it stops at 0, so path1
+            ' is "" and the whole text is written.
+            StrLen = Len(TextBox1.Text)
+            Do While StrLen > 0 AndAlso Mid(TextBox1.Text, StrLen, 1) <> "\" AndAlso Mid(TextBox1.Text, StrLen, 1) <> "/"
+                StrLen = StrLen - 1
+            Loop
+            path1 = Microsoft.VisualBasic.Left(TextBox1.Text, Math.Max(StrLen - 1, 0))                 'Pfad bis zum "\" oder "/"
+            path2 = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)   'Roadname ohne Pfad
 
-        ' The bare name is stored only when the folder equals the startup path exactly. Otherwise
-        ' the whole text is written.
-        If path1 <> Application.StartupPath Then                'Falls File nicht im gleichen Verzeichnis wie Exe liegt, Pfad + Filename abspeichern
-            Print(1, "Roadfile=" & TextBox1.Text & vbCr)
-        Else
-            Print(1, "Roadfile=" & path2 & vbCr)                'Nur Filename abspeichern
-        End If
+            ' The bare name is stored only when the folder equals the startup path exactly. Otherwise
+            ' the whole text is written.
+            If path1 <> Application.StartupPath Then                'Falls File nicht im gleichen Verzeichnis wie Exe liegt, Pfad + Filename abspeichern
+                Print(1, "Roadfile=" & TextBox1.Text & vbCr)
+            Else
+                Print(1, "Roadfile=" & path2 & vbCr)                'Nur Filename abspeichern
+            End If
 
-        ' Reads past the old value under the header so it is replaced, not kept next to the new
-        ' line.
-        Input(2, Satz)      'Original-Line wegspeichern: ""
+            ' Reads past the old value under the header so it is replaced, not kept next to the new
+            ' line.
+            Input(2, Satz)      'Original-Line wegspeichern: ""
 
-        Do Until EOF(2) = True
-            Input(2, Satz)
-            Print(1, Satz & vbCr)
-        Loop
-
-        ' Both files must be closed before the delete and move act on them by name.
-        FileClose(2)        'Beide Files schließen
-        FileClose(1)
+            Do Until EOF(2) = True
+                Input(2, Satz)
+                Print(1, Satz & vbCr)
+            Loop
+        Finally
+            ' Both files are closed also when a read fails, so that the next save can open them;
+            ' they must be closed before the delete and move act on them by name.
+            FileClose(2)        'Beide Files schließen
+            FileClose(1)
+        End Try
 
         ' The original is removed first because the FileSystemObject's MoveFile fails if the
         ' target exists.
@@ -93,10 +97,10 @@ Public Class Roadfile
         Dim path, name As String
 
         StrLen = Len(TextBox1.Text)
-        Do While Mid(TextBox1.Text, StrLen, 1) <> "\" And Mid(TextBox1.Text, StrLen, 1) <> "/"       'Maximale Länge des Pfades (only) bestimmen
+        Do While StrLen > 0 AndAlso Mid(TextBox1.Text, StrLen, 1) <> "\" AndAlso Mid(TextBox1.Text, StrLen, 1) <> "/"       'Maximale Länge des Pfades (only) bestimmen
             StrLen = StrLen - 1
         Loop
-        path = Microsoft.VisualBasic.Left(TextBox1.Text, StrLen - 1)                  'Pfad (only) bestimmen
+        path = Microsoft.VisualBasic.Left(TextBox1.Text, Math.Max(StrLen - 1, 0))                  'Pfad (only) bestimmen
         name = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)    'Filename (ohne Pfad) bestimmen
         OpenFileDialog1.InitialDirectory = path                 'Pfad zu diesen Verzeichnis
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then      '"Datei-öffnen"-Dialog

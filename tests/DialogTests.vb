@@ -73,6 +73,50 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub OK_stores_a_name_without_a_folder_as_typed()
+        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map")
+
+        Save(New Roadfile, "strassen.txt")
+        Save(New Mapfile, "karte.map")
+
+        Assert.Equal({"[Roadfile]", "Roadfile=strassen.txt", "[Mapfile]", "Mapfile=karte.map"}, Records())
+    End Sub
+
+    <Fact>
+    Public Sub A_failed_OK_leaves_the_files_free_for_the_next()
+        For Each Dialog As Object In New Object() {New Roadfile, New Mapfile}
+            ' Without its header the dialog reads past the end of the file.
+            Write_ini("[Other]", "Key=1")
+            Assert.ThrowsAny(Of Exception)(Sub() Save(Dialog, "D:\daten\a.txt"))
+
+            Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map")
+            Save(Dialog, "D:\daten\b.txt")
+            Assert.Contains("=D:\daten\b.txt", File.ReadAllText(Ini))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Browse_opens_on_a_name_without_a_folder()
+        ' The file dialog is modal: a timer in its loop closes it, which cancels it.
+        Dim Timer As New Timer With {.Interval = 200}
+        AddHandler Timer.Tick, Sub()
+                                   For Each Open As Form In Application.OpenForms
+                                       If Not TypeOf Open Is Roadfile And Not TypeOf Open Is Mapfile Then Open.Close() : Exit For
+                                   Next
+                               End Sub
+        Timer.Start()
+
+        For Each Dialog As Form In New Form() {New Roadfile, New Mapfile}
+            Dialog.Show()
+            Dialog.Controls("TextBox1").Text = "strassen.txt"
+            CType(Dialog.Controls("Button3"), Button).PerformClick()
+            Assert.Equal("strassen.txt", Dialog.Controls("TextBox1").Text)
+            Dialog.Close()
+        Next
+        Timer.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub Abbrechen_closes_without_writing()
         Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map")
 
