@@ -38,7 +38,7 @@ Public Class Mapfile
             ' Each record is copied before the check, so the [Mapfile] header itself stays in the
             ' output.
             Do Until Satz = "[Mapfile]" Or EOF(2) = True
-                Input(2, Satz)
+                Satz = LineInput(2)
                 Print(1, Satz & vbCr)
             Loop
 
@@ -60,11 +60,11 @@ Public Class Mapfile
             End If
 
             ' Discards the record that held the previous map entry.
-            Input(2, Satz)  'Original-Line wegspeichern: ""
+            Satz = LineInput(2)  'Original-Line wegspeichern: ""
 
             ' Copies the remaining records to the end of the source.
             Do Until EOF(2) = True
-                Input(2, Satz)
+                Satz = LineInput(2)
                 Print(1, Satz & vbCr)
             Loop
         Finally

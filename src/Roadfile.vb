@@ -29,7 +29,7 @@ Public Class Roadfile
             ' The header is printed before the test, so it stays in the copy. Satz starts as Nothing,
             ' which never equals the header, so at least one record is read.
             Do Until Satz = "[Roadfile]" Or EOF(2) = True
-                Input(2, Satz)
+                Satz = LineInput(2)
                 ' Print adds no line end, so vbCr is the only separator written.
                 Print(1, Satz & vbCr)
             Loop
@@ -54,10 +54,10 @@ Public Class Roadfile
 
             ' Reads past the old value under the header so it is replaced, not kept next to the new
             ' line.
-            Input(2, Satz)      'Original-Line wegspeichern: ""
+            Satz = LineInput(2)      'Original-Line wegspeichern: ""
 
             Do Until EOF(2) = True
-                Input(2, Satz)
+                Satz = LineInput(2)
                 Print(1, Satz & vbCr)
             Loop
         Finally

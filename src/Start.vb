@@ -24,9 +24,9 @@ Public Module Start
 
         FileOpen(2, Application.StartupPath & "\n-Median.ini", OpenMode.Input)
         Do Until Satz = Header Or EOF(2) = True
-            Input(2, Satz)
+            Satz = LineInput(2)
         Loop
-        Input(2, Satz)
+        Satz = LineInput(2)
         FileClose(2)        'Vor dem Dialog schließen: die Dialoge benutzen die Files 1 und 2
 
         Satz = Mid(Satz, Len(Prefix) + 1)

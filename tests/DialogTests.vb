@@ -31,34 +31,34 @@ Public Class DialogTests
 
     <Fact>
     Public Sub Start_fill_then_OK_keeps_each_entry()
-        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\city.map")
+        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\Weg, alt.map")
 
         Save(New Roadfile, Start.Read_ini("[Roadfile]", "Roadfile="))
         Save(New Mapfile, Start.Read_ini("[Mapfile]", "Mapfile="))
 
-        Assert.Equal({"[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\city.map"}, Records())
+        Assert.Equal({"[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\Weg, alt.map"}, Records())
     End Sub
 
     <Fact>
     Public Sub Roadfile_OK_replaces_only_its_entry()
-        Write_ini("[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=roads.txt", "[Other]", "Key=1")
+        Write_ini("[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=roads.txt", "[Other]", "Name=""Weg, alt"",2")
 
         Save(New Roadfile, Folder & "\strassen.txt")
-        Assert.Equal({"[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=strassen.txt", "[Other]", "Key=1"}, Records())
+        Assert.Equal({"[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=strassen.txt", "[Other]", "Name=""Weg, alt"",2"}, Records())
 
         ' The second save reads the file that the first one wrote with vbCr alone between records.
         Save(New Roadfile, "D:\daten\strassen.txt")
-        Assert.Equal({"[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=D:\daten\strassen.txt", "[Other]", "Key=1"}, Records())
+        Assert.Equal({"[Mapfile]", "Mapfile=city.map", "[Roadfile]", "Roadfile=D:\daten\strassen.txt", "[Other]", "Name=""Weg, alt"",2"}, Records())
         Assert.False(File.Exists(Path.Combine(Folder, "n-Median2.ini")))
     End Sub
 
     <Fact>
     Public Sub Mapfile_OK_replaces_only_its_entry()
-        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map", "[Other]", "Key=1")
+        Write_ini("[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=city.map", "[Other]", "Name=""Weg, alt"",2")
 
         Save(New Mapfile, "D:\maps\karte.map")
 
-        Assert.Equal({"[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\karte.map", "[Other]", "Key=1"}, Records())
+        Assert.Equal({"[Roadfile]", "Roadfile=roads.txt", "[Mapfile]", "Mapfile=D:\maps\karte.map", "[Other]", "Name=""Weg, alt"",2"}, Records())
         Assert.False(File.Exists(Path.Combine(Folder, "n-Median2.ini")))
     End Sub
 
