@@ -26,7 +26,6 @@ Public Class Mapfile
         Dim Satz As String
         Dim StrLen As Integer
 
-        oFSO = New Object               'Deklaration des FSO als Objekt
         oFSO = CreateObject("Scripting.FileSystemObject")   'Variable oFSO wird als echtes Objekt erzeugt.
 
         ' File numbers 2 (source) and 1 (copy) are shared with Roadfile.Save_ini and are released

@@ -17,7 +17,6 @@ Public Class Roadfile
         Dim Satz As String
         Dim StrLen As Integer
 
-        oFSO = New Object               'Deklaration des FSO als Objekt
         oFSO = CreateObject("Scripting.FileSystemObject")   'Variable oFSO wird als echtes Objekt erzeugt.
 
         ' File 2 is the original and file 1 the new copy. Mapfile.Save_ini uses the same numbers,
