@@ -20,7 +20,6 @@ Public Class Mapfile
     Sub Save_ini()
 
         Dim oFSO As Object
-        Dim path As String
         Dim path1 As String
         Dim path2 As String
         Dim Satz As String
@@ -91,14 +90,13 @@ Public Class Mapfile
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim StrLen As Integer
-        Dim path, name As String
+        Dim path As String
 
         StrLen = Len(TextBox1.Text)
         Do While StrLen > 0 AndAlso Mid(TextBox1.Text, StrLen, 1) <> "\" AndAlso Mid(TextBox1.Text, StrLen, 1) <> "/"       'Maximale Länge des Pfades (only) bestimmen
             StrLen = StrLen - 1
         Loop
         path = Microsoft.VisualBasic.Left(TextBox1.Text, Math.Max(StrLen - 1, 0))                  'Pfad (only) bestimmen
-        name = Microsoft.VisualBasic.Right(TextBox1.Text, Len(TextBox1.Text) - StrLen)    'Filename (ohne Pfad) bestimmen
         OpenFileDialog1.InitialDirectory = path                 'Pfad zu diesen Verzeichnis
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then      '"Datei-öffnen"-Dialog
             TextBox1.Text = OpenFileDialog1.FileName                'Filename übernehmen
